@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 
 Public Class FootPrints
 
-    Public iNORVOVIOCompanyID As Integer = 0
+    Public iVMLCompanyID As Integer = 0
     Public sCompanyName As String = ""
     Public sCompanyPhone As String = ""
     Public sCompanyEmail As String = ""
@@ -41,16 +41,16 @@ Public Class FootPrints
 
     Public Sub WriteSuccess(ByVal fpid As FootPrintType, Optional ByVal iDownloadPercent As Integer = 0)
         Dim oSQL As New SQL(False)
-        If oSQL.OpenNORVOVIOConnection Then
-            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP.ToString, "'", "") & "," & iNORVOVIOCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",1,NULL,'" & sGUID & "',GetDate())")
+        If oSQL.OpenVMLConnection Then
+            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP.ToString, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",1,NULL,'" & sGUID & "',GetDate())")
             oSQL.CloseConnection()
         End If
     End Sub
 
     Public Sub WriteFail(ByVal fpid As FootPrintType, ByVal sErrorText As String, Optional ByVal iDownloadPercent As Integer = 0)
         Dim oSQL As New SQL(False)
-        If oSQL.OpenNORVOVIOConnection Then
-            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP, "'", "") & "," & iNORVOVIOCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",0," & oSQL.FixSQL(sErrorText, "'", "") & ",'" & sGUID & "',GetDate())")
+        If oSQL.OpenVMLConnection Then
+            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",0," & oSQL.FixSQL(sErrorText, "'", "") & ",'" & sGUID & "',GetDate())")
             oSQL.CloseConnection()
         End If
     End Sub

@@ -25,7 +25,7 @@ Public Class InstallMenu
         If e.KeyCode = Keys.Enter Then
             ' Both tests must pass before anything changes, so a rejected code leaves the menu
             ' hidden and both paths as they were.
-            If Len(mitbCode.Text) = 5 AndAlso mitbCode.Text.ToLower.Substring(0, 4) = "belbevik" Then
+            If Len(mitbCode.Text) = 9 AndAlso mitbCode.Text.ToLower.Substring(0, 8) = "belbevik" Then
                 InstallToolStripMenuItem.Visible = True
                 ' The code's last character becomes the drive letter. A code ending in D gives
                 ' "D:\", and the next line then gives "D:\Pro Gold i2\ProGoldInstall\".
