@@ -856,7 +856,7 @@ Imports Microsoft.Win32
     ''' rather than 120.
     ''' </summary>
     Private Function VMLConnectionSettings() As Boolean
-        sServer = "sql1.taronetwork.example"
+        sServer = My.Settings.SQLServer
         sDatabase = "Progress"
         sUserID = "BelbevikClients"
         sPassword = "<password>"
@@ -871,7 +871,7 @@ Imports Microsoft.Win32
     ''' </summary>
     Private Function SupportConnectionSettings() As Boolean
 
-        sServer = "sql1.taronetwork.example"
+        sServer = My.Settings.SQLServer
         sDatabase = "SupportCenter"
         sUserID = "BelbevikClients"
         sPassword = "<password>"

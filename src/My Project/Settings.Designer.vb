@@ -28,6 +28,14 @@ Namespace My
                 Return CType(Me("InstallHelp"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("sql1.taronetwork.example")> _
+        Public ReadOnly Property SQLServer() As String
+            Get
+                Return CType(Me("SQLServer"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
