@@ -50,7 +50,7 @@ Public Class FootPrints
     Public Sub WriteFail(ByVal fpid As FootPrintType, ByVal sErrorText As String, Optional ByVal iDownloadPercent As Integer = 0)
         Dim oSQL As New SQL(False)
         If oSQL.OpenVMLConnection Then
-            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",0," & oSQL.FixSQL(sErrorText, "'", "") & ",'" & sGUID & "',GetDate())")
+            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP.ToString, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",0," & oSQL.FixSQL(sErrorText, "'", "") & ",'" & sGUID & "',GetDate())")
             oSQL.CloseConnection()
         End If
     End Sub

@@ -64,8 +64,9 @@ Public Class InstallMenu
     Private Sub ProGoldI2ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProGoldI2ToolStripMenuItem.Click
         Try
             ' TARGETDIR is wrapped in Chr(34) quotes because the path has spaces. For drive D this
-            ' gives TARGETDIR="D:\Pro Gold i2\Pro Gold\".
-            Dim proc As Process = Process.Start(sDownloadPath + "ProGold\SetupProGoldi2.msi", "/qn TARGETDIR=" & Chr(34) & InstallDrive + "Pro Gold i2\Pro Gold\" & Chr(34))
+            ' gives TARGETDIR="D:\Pro Gold i2\Pro Gold" (no backslash before the closing quote, which
+            ' would escape it).
+            Dim proc As Process = Process.Start(sDownloadPath + "ProGold\SetupProGoldi2.msi", "/qn TARGETDIR=" & Chr(34) & InstallDrive + "Pro Gold i2\Pro Gold" & Chr(34))
             proc.WaitForExit()
             MessageBox.Show("Install Complete", "Install Complete", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch ex As Exception
@@ -75,7 +76,7 @@ Public Class InstallMenu
 
     Private Sub ProGoldUtilitiesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProGoldUtilitiesToolStripMenuItem.Click
         Try
-            Dim proc As Process = Process.Start(sDownloadPath + "PGUtilities\Vista_Install.msi", "/qn TARGETDIR=" & Chr(34) & InstallDrive + "Pro Gold i2\Pro Gold Utilities\" & Chr(34))
+            Dim proc As Process = Process.Start(sDownloadPath + "PGUtilities\Vista_Install.msi", "/qn TARGETDIR=" & Chr(34) & InstallDrive + "Pro Gold i2\Pro Gold Utilities" & Chr(34))
             proc.WaitForExit()
             MessageBox.Show("Install Complete", "Install Complete", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch ex As Exception
@@ -99,7 +100,7 @@ Public Class InstallMenu
         Try
             ' /qb shows basic progress instead of none, and installs a named ProGold instance with
             ' SQL authentication under the chosen drive.
-            Dim proc As Process = Process.Start(sDownloadPath + "SQLExpress\Setup.exe", "/qb SAPWD=" & Chr(34) & "SA_PASSWORD_PLACEHOLDER" & Chr(34) & " INSTANCENAME=ProGold SECURITYMODE=SQL DISABLENETWORKPROTOCOLS=0 ADDLOCAL=ALL INSTALLSQLDIR=" & Chr(34) & InstallDrive + "Pro Gold i2\\Microsoft SQL Server\" & Chr(34))
+            Dim proc As Process = Process.Start(sDownloadPath + "SQLExpress\Setup.exe", "/qb SAPWD=" & Chr(34) & "SA_PASSWORD_PLACEHOLDER" & Chr(34) & " INSTANCENAME=ProGold SECURITYMODE=SQL DISABLENETWORKPROTOCOLS=0 ADDLOCAL=ALL INSTALLSQLDIR=" & Chr(34) & InstallDrive + "Pro Gold i2\\Microsoft SQL Server" & Chr(34))
             proc.WaitForExit()
             MessageBox.Show("Install Complete", "Install Complete", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch ex As Exception

@@ -382,7 +382,7 @@ Public Class InstallProgress
 
 
             'Install Pro Gold
-            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "ProGold\SetupProGoldi2.msi", "/qn TARGETDIR=""" + InstallDrive + "Pro Gold i2\Pro Gold\""")
+            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "ProGold\SetupProGoldi2.msi", "/qn TARGETDIR=""" + InstallDrive + "Pro Gold i2\Pro Gold""")
             SafeUpdateProgress("Installing Pro Gold i2", 1, "Installing Pro Gold i2.")
             SafeSetDownloadPercent(40)
             SafeSetMarquee()
@@ -396,7 +396,7 @@ Public Class InstallProgress
 
 
             'Install Utils
-            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "PGUtilities\Vista_Install.msi", "/qn TARGETDIR=""" + InstallDrive + "Pro Gold i2\Pro Gold Utilities\""")
+            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "PGUtilities\Vista_Install.msi", "/qn TARGETDIR=""" + InstallDrive + "Pro Gold i2\Pro Gold Utilities""")
             SafeUpdateProgress("Installing Pro Gold Utilities", 1, "Installing Pro Gold i2.")
             SafeSetDownloadPercent(50)
             SafeSetMarquee()
@@ -424,7 +424,7 @@ Public Class InstallProgress
 
 
             'Install SQL
-            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "SQLExpress\Setup.exe", "/qb SAPWD=""<SA_PASSWORD>"" INSTANCENAME=ProGold SECURITYMODE=SQL DISABLENETWORKPROTOCOLS=0 ADDLOCAL=ALL INSTALLSQLDIR=""" + InstallDrive + "Pro Gold i2\\Microsoft SQL Server\""")
+            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "SQLExpress\Setup.exe", "/qb SAPWD=""<SA_PASSWORD>"" INSTANCENAME=ProGold SECURITYMODE=SQL DISABLENETWORKPROTOCOLS=0 ADDLOCAL=ALL INSTALLSQLDIR=""" + InstallDrive + "Pro Gold i2\\Microsoft SQL Server""")
             SafeUpdateProgress("Installing SQL Server Express", 1, "Installing Pro Gold i2.")
             SafeSetDownloadPercent(80)
             SafeSetMarquee()
