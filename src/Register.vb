@@ -92,7 +92,7 @@ Public Class Register
         End If
     End Sub
     Public Sub AddLink(ByRef lnk As LinkLabel, ByVal Page As Integer)
-        Dim lnkLinks As New LinkLabel.Link
+        Dim lnkLinks As New LinkLabel.Link(0, lnk.Text.Length)
         lnk.Links.Clear()
         lnkLinks.LinkData = "http://www.vendorhelp.example/help/help.htm#Page" & Page
         lnk.Links.Add(lnkLinks)
@@ -239,7 +239,7 @@ Public Class Register
             End If
         Catch ex As Exception
             MessageBox.Show("Unable to initialize downloader", "Finalize Error Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Process.Start(My.MySettings.Default.HelpUrl.ToString)
+            OpenPage(My.MySettings.Default.HelpUrl.ToString)
         End Try
     End Sub
     Public Sub StartPleaseWait()
@@ -433,7 +433,7 @@ Public Class Register
             Return sBody
         Catch ex As Exception
             MessageBox.Show("Unable to generate body", "Generate Body Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Process.Start(My.MySettings.Default.HelpUrl.ToString)
+            OpenPage(My.MySettings.Default.HelpUrl.ToString)
             Return sFields
         End Try
     End Function
@@ -458,7 +458,7 @@ Public Class Register
             Return sBody
         Catch ex As Exception
             MessageBox.Show("Unable to generate body", "Generate Body Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Process.Start(My.MySettings.Default.HelpUrl.ToString)
+            OpenPage(My.MySettings.Default.HelpUrl.ToString)
             Return sBody
         End Try
     End Function
@@ -578,7 +578,7 @@ Public Class Register
             End If
         Catch ex As Exception
             MessageBox.Show("Unable to confirm registration", "Registration Confirmation Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Process.Start(My.MySettings.Default.HelpUrl.ToString)
+            OpenPage(My.MySettings.Default.HelpUrl.ToString)
 
             Try
                 oFootPrints.WriteFail(FootPrints.FootPrintType.Registration_Emails, ex.Message, 0)
@@ -827,7 +827,7 @@ Public Class Register
             Return bReturnFlag
         Catch ex As Exception
             MessageBox.Show("Unable to validate form", "Validate Form Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Process.Start(My.MySettings.Default.HelpUrl.ToString)
+            OpenPage(My.MySettings.Default.HelpUrl.ToString)
             Return bReturnFlag
         End Try
     End Function
@@ -1068,7 +1068,7 @@ Public Class Register
             End If
         Catch ex As Exception
             MessageBox.Show("Unable to register software", "Register Software Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Process.Start(My.MySettings.Default.HelpUrl.ToString)
+            OpenPage(My.MySettings.Default.HelpUrl.ToString)
             Try
                 oFootPrints.sCompanyName = Me.tbCompanyName.Text
                 oFootPrints.sCompanyPhone = Me.tbPhone.Text
@@ -1227,6 +1227,15 @@ Public Class Register
         End If
     End Function
     Private Sub PageLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-        System.Diagnostics.Process.Start(e.Link.LinkData.ToString)
+        OpenPage(e.Link.LinkData.ToString)
+    End Sub
+    ' Opens a help page in the desktop's browser. Mono on Linux (6.6 and later) no longer hands a URL to
+    ' xdg-open itself (mono/mono#19836), so there xdg-open is started by name.
+    Public Sub OpenPage(ByVal sUrl As String)
+        Try
+            System.Diagnostics.Process.Start(sUrl)
+        Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+            System.Diagnostics.Process.Start("xdg-open", """" & sUrl & """")
+        End Try
     End Sub
 End Class
