@@ -1,16 +1,14 @@
 ' Test helpers: answers the program's modal dialogs, counts stand-in database rows, calls handlers.
 Imports System.Windows.Forms
 
-''' <summary>While alive, presses the accept (or first) button of each modal dialog the program shows
+''' <summary>While alive, presses the first button of each modal dialog the program shows
 ''' and records the dialog's texts in Seen.</summary>
 Public Class DialogAnswerer
     Implements IDisposable
     Public ReadOnly Seen As New List(Of String)
-    Private ReadOnly sButton As String
     Private WithEvents oTimer As New Timer With {.Interval = 100}
 
-    Public Sub New(Optional ByVal Button As String = "")
-        sButton = Button
+    Public Sub New()
         oTimer.Start()
     End Sub
 
@@ -26,11 +24,8 @@ Public Class DialogAnswerer
         For Each oForm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
             If Not oForm.Modal OrElse Not oForm.Visible Then Continue For
             Seen.Add(Texts(oForm))
-            Dim oPress As Button = Nothing
-            For Each oButton As Button In AllButtons(oForm)
-                If oPress Is Nothing OrElse oButton.Text = sButton Then oPress = oButton
-            Next
-            If oPress Is Nothing Then oForm.DialogResult = DialogResult.OK Else oPress.PerformClick()
+            Dim oButtons As List(Of Button) = AllButtons(oForm)
+            If oButtons.Count = 0 Then oForm.DialogResult = DialogResult.OK Else oButtons(0).PerformClick()
         Next
     End Sub
 
