@@ -13,8 +13,10 @@ Public Class RulesTests
 
     <Test>
     Public Sub ValidateForm_MarksMissingAndInvalidFields()
+        ForgetRegistration()
         Using f As New Register
             f.Show()
+            f.SelectTab(1)
             Assert.IsFalse(f.ValidateForm())
             For Each oLabel As Label In {Member(f, "lblCompanyNameError"), Member(f, "lblAddress1Error"), Member(f, "lblCityError"), Member(f, "lblStateError"), Member(f, "lblZipError"),
                                          Member(f, "lblPhoneError"), Member(f, "lblFaxError"), Member(f, "lblEmailError"), Member(f, "lblHttpError"), Member(f, "lblFranchiseError"),
