@@ -113,11 +113,13 @@ Public Class Register
     Private Sub tcInformation_Selecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles tcInformation.Selecting
         If e.TabPageIndex = 1 Then
             If Not ValidateRegistrationCode() Then
-                SelectTab(0)
+                e.Cancel = True
+                BeginInvoke(New Action(Of Integer)(AddressOf SelectTab), 0)
             Else
                 If rbYes.Checked = True Then
                     'Don't need to go to register page
                     StartDownload(False)
+                    e.Cancel = True
                 ElseIf rbYes.Checked = False Then
                     Try
                         oFootPrints.WriteSuccess(FootPrints.FootPrintType.View_Registration, 0)
@@ -128,14 +130,17 @@ Public Class Register
             End If
         ElseIf e.TabPageIndex = 2 Then
             If Not ValidateRegistrationCode() Then
-                SelectTab(0)
+                e.Cancel = True
+                BeginInvoke(New Action(Of Integer)(AddressOf SelectTab), 0)
             Else
                 If Not ValidateForm() And (rbNo.Checked = True Or rbNo1.Checked) Then
-                    SelectTab(1)
+                    e.Cancel = True
+                    BeginInvoke(New Action(Of Integer)(AddressOf SelectTab), 1)
                 Else
                     If rbYes.Checked = True Then
                         'Don't need to go to finalize page
                         StartDownload(False)
+                        e.Cancel = True
                     End If
                 End If
             End If

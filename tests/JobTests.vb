@@ -30,6 +30,10 @@ Public Class JobTests
         Return f
     End Function
 
+    Private Shared Function PagesShown(ByVal f As Register) As Boolean()
+        Return CType(Member(f, "tcInformation"), TabControl).TabPages.Cast(Of TabPage).Select(Function(p) p.Visible).ToArray
+    End Function
+
     <Test, Order(1)>
     Public Sub Job1_StartFillsTheListsAndLogsTheLaunch()
         Dim iLaunches As Integer = CInt(Scalar("Select count(*) from FootPrints where FootPrintTypeID=1"))
@@ -44,24 +48,44 @@ Public Class JobTests
         Assert.AreEqual(iMails + 1, CInt(Scalar("Select count(*) from MailOutbox")))
     End Sub
 
-    <Test, Order(2)>
+    ' Jobs 2 and 5 run last: once InstallProgress has ended with Application.Exit, Mono keeps the next
+    ' Register's first web request waiting for its 100 s timeout.
+    <Test, Order(7)>
     Public Sub Job2_WorkstationCodeWritesTheRegistration()
-        Using f As New Register
+        File.WriteAllText(Environment.GetEnvironmentVariable("STANDIN_LOG"), "")
+        Using oAnswer As New DialogAnswerer
+            Dim f As New Register
+            f.Show()
             Member(f, "rbYes").Checked = True
+            Member(f, "tbRegCode").Text = "NOTACODE"
+            f.SelectTab(1)
+            Application.DoEvents()
+            Assert.AreEqual(0, Member(f, "tcInformation").SelectedIndex, "a wrong code stays on Welcome")
+            Assert.AreEqual({True, False, False}, PagesShown(f), "only the selected page shows")
             Member(f, "tbRegCode").Text = "E010B45E"
-            Assert.IsTrue(f.ValidateRegistrationCode())
-            Assert.AreEqual("Lakeside Realty", Member(f, "tbCompanyName").Text)
+            f.SelectTab(1)
+            Assert.IsTrue(f.IsDisposed, "Register hands on to InstallProgress")
+            Assert.AreEqual("1001", Registration("RegCode"))
+            Assert.AreNotEqual("", Registration("KeyCode"))
+            Assert.IsTrue(WaitFor(Function() Registration("Complete") = "Success" AndAlso StandInLog.Contains("Vista_Tray.exe"), 120), String.Join(" | ", oAnswer.Seen))
         End Using
-        Assert.AreEqual("1001", Registration("RegCode"))
-        Assert.AreNotEqual("", Registration("KeyCode"))
     End Sub
 
     <Test, Order(3)>
     Public Sub Job3_ValidFormAsksToConfirmTheEmail()
         Using f As Register = FilledRegister(), oAnswer As New DialogAnswerer
-            Assert.IsTrue(f.ValidateForm())
+            Dim tc As TabControl = Member(f, "tcInformation")
+            Member(f, "tbEmail").Text = "ann@harbour"
+            f.SelectTab(2)
+            WaitFor(Function() tc.SelectedIndex = 1, 5)
+            Assert.AreEqual(1, tc.SelectedIndex, "an incomplete form goes to the Register page")
+            Assert.AreEqual({False, True, False}, PagesShown(f), "only the selected page shows")
+            Assert.AreEqual("* (Invalid)", Member(f, "lblEmailError").Text)
+            Member(f, "tbEmail").Text = "ann@harbour.com"
+            f.SelectTab(2)
             Assert.IsTrue(oAnswer.Seen.Exists(Function(s) s.Contains("ann@harbour.com")), "VerifyEmail was shown")
-            Assert.AreEqual("ann@harbour.com", Member(f, "tbEmail").Text)
+            Assert.AreEqual(2, tc.SelectedIndex)
+            Assert.AreEqual({False, False, True}, PagesShown(f))
         End Using
     End Sub
 
@@ -92,7 +116,7 @@ Public Class JobTests
         Assert.AreEqual("127.0.0.1", Scalar("Select Public_IP from FootPrints order by FootPrintID desc"))
     End Sub
 
-    <Test, Order(7)>
+    <Test, Order(8)>
     Public Sub Job5_InstallProgressDownloadsInstallsAndFinishes()
         File.WriteAllText(Environment.GetEnvironmentVariable("STANDIN_LOG"), "")
         Using oAnswer As New DialogAnswerer
