@@ -20,7 +20,7 @@ Public Class InstallMenu
     ''' <summary>
     ''' Only Enter is acted on; other keys go on to the text box as normal typing.
     ''' </summary>
-    Private Sub mitbCode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles mitbCode.KeyDown
+    Private Sub mitbCode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles mitbCode.KeyDown, mitbCode.KeyUp
 
         If e.KeyCode = Keys.Enter Then
             ' Both tests must pass before anything changes, so a rejected code leaves the menu

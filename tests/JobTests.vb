@@ -142,7 +142,7 @@ Public Class JobTests
         Using f As New InstallMenu, oAnswer As New DialogAnswerer
             f.Show()
             Member(f, "mitbCode").Text = "belbevikC"
-            CallMember(f, "mitbCode_KeyDown", Member(f, "mitbCode"), New KeyEventArgs(Keys.Enter))
+            CallMember(Member(f, "mitbCode").TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
             Assert.IsTrue(Member(f, "InstallToolStripMenuItem").Available)
             Member(f, "ProGoldUtilitiesToolStripMenuItem").PerformClick()
             Assert.IsTrue(oAnswer.Seen.Exists(Function(s) s.Contains("Install Complete")))

@@ -92,7 +92,7 @@ Public Class RulesTests
             f.Show()
             For Each sCode As String In {"belbevi", "belbevikXY", "belbevaxC"}
                 Member(f, "mitbCode").Text = sCode
-                CallMember(f, "mitbCode_KeyDown", Member(f, "mitbCode"), New KeyEventArgs(Keys.Enter))
+                CallMember(Member(f, "mitbCode").TextBox, "OnKeyUp", New KeyEventArgs(Keys.Enter))
                 Assert.IsFalse(Member(f, "InstallToolStripMenuItem").Available, sCode)
             Next
         End Using
