@@ -42,16 +42,22 @@ Public Class FootPrints
     Public Sub WriteSuccess(ByVal fpid As FootPrintType, Optional ByVal iDownloadPercent As Integer = 0)
         Dim oSQL As New SQL(False)
         If oSQL.OpenVMLConnection Then
-            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP.ToString, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",1,NULL,'" & sGUID & "',GetDate())")
-            oSQL.CloseConnection()
+            Try
+                oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP?.ToString, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",1,NULL,'" & sGUID & "',GetDate())")
+            Finally
+                oSQL.CloseConnection()
+            End Try
         End If
     End Sub
 
     Public Sub WriteFail(ByVal fpid As FootPrintType, ByVal sErrorText As String, Optional ByVal iDownloadPercent As Integer = 0)
         Dim oSQL As New SQL(False)
         If oSQL.OpenVMLConnection Then
-            oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP.ToString, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",0," & oSQL.FixSQL(sErrorText, "'", "") & ",'" & sGUID & "',GetDate())")
-            oSQL.CloseConnection()
+            Try
+                oSQL.Execute("Insert into FootPrints ([FootPrintTypeID],[Public_IP],[Local_IP],[Company_ID],[CompanyName],[CompanyPhone],[CompanyEmail],[DownloadPercent],[Success],[ErrorText],[GUIDCode],DateTimeStamp) Values(" & fpid & "," & oSQL.FixSQL(GetPublicIP, "'", "") & "," & oSQL.FixSQL(GetLocalIP?.ToString, "'", "") & "," & iVMLCompanyID & "," & oSQL.FixSQL(sCompanyName, "'", "") & "," & oSQL.FixSQL(sCompanyPhone, "'", "") & "," & oSQL.FixSQL(sCompanyEmail, "'", "") & "," & iDownloadPercent & ",0," & oSQL.FixSQL(sErrorText, "'", "") & ",'" & sGUID & "',GetDate())")
+            Finally
+                oSQL.CloseConnection()
+            End Try
         End If
     End Sub
 
@@ -97,7 +103,7 @@ Public Class FootPrints
             keyCR = Registry.ClassesRoot.OpenSubKey(sKey)
         Catch ex As Exception
             MessageBox.Show("Unable to find registry information." & vbCrLf & vbCrLf & ex.Message, "Check Access Version Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            Return False
+            Return ""
         End Try
 
         If Not keyCR Is Nothing Then
@@ -105,8 +111,9 @@ Public Class FootPrints
                 sResult = keyCR.GetValue("")
             Catch ex As Exception
                 MessageBox.Show("Unable to find registry value." & vbCrLf & vbCrLf & ex.Message, "Check Access Version Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-                Return False
+                Return ""
             End Try
+            keyCR.Close()
         End If
 
         If sResult = "" Then
@@ -183,6 +190,8 @@ Public Class FootPrints
         oPageStream = oClient.OpenRead("http://support.example/whois.aspx")
         oReader = New StreamReader(oPageStream)
         sPublicIP = oReader.ReadToEnd
+        oReader.Close()
+        oClient.Dispose()
         Return sPublicIP
     End Function
 

@@ -7,8 +7,8 @@ Public Class InstallProgress
 
     Dim sFileList As String = "ProGoldi2InstallB.exe"
     Dim URL As String = "update.downloads.example"
-    Dim UserID As String = "<FTP_USER>"
-    Dim Password As String = "<FTP_PASSWORD>"
+    Dim UserID As String = My.Settings.FTPUserID
+    Dim Password As String = My.Settings.FTPPassword
     Dim sServerPath As String = "ProGoldInstallFiles"
     Dim Port As Integer = 21
     Private WithEvents t As New Timers.Timer
@@ -17,7 +17,7 @@ Public Class InstallProgress
     Dim iTotalSize As Integer = 1
     Dim iUnique As Integer = -1
     Dim sDownloadPath As String = ""
-    Public InstallSQL As Boolean = False
+    Public InstallSQL As Boolean = True
     Public InstallDrive As String
     Public oFootPrints As FootPrints
     Public iLastProgress As Integer = 0
@@ -135,7 +135,7 @@ Public Class InstallProgress
             End If
 
             Try
-                oFootPrints.WriteSuccess(FootPrints.FootPrintType.Install_Canceled, 0)
+                If Not e.Cancel Then oFootPrints.WriteSuccess(FootPrints.FootPrintType.Install_Canceled, 0)
             Catch ex As Exception
 
             End Try
@@ -198,8 +198,8 @@ Public Class InstallProgress
 
         Catch ex As Exception
             URL = "update.downloads.example"
-            UserID = "<FTP_USER>"
-            Password = "<FTP_PASSWORD>"
+            UserID = My.Settings.FTPUserID
+            Password = My.Settings.FTPPassword
             sServerPath = "ProGoldInstallFiles"
         End Try
     End Sub
@@ -234,6 +234,8 @@ Public Class InstallProgress
                 'Now All downloadeded we should begin the install.
                 ExecuteInstall()
             End If
+        Else
+            ExecuteInstall()
         End If
     End Sub
 
@@ -424,17 +426,19 @@ Public Class InstallProgress
 
 
             'Install SQL
-            pHandle = System.Diagnostics.Process.Start(sDownloadPath + "SQLExpress\Setup.exe", "/qb SAPWD=""<SA_PASSWORD>"" INSTANCENAME=ProGold SECURITYMODE=SQL DISABLENETWORKPROTOCOLS=0 ADDLOCAL=ALL INSTALLSQLDIR=""" + InstallDrive + "Pro Gold i2\\Microsoft SQL Server""")
-            SafeUpdateProgress("Installing SQL Server Express", 1, "Installing Pro Gold i2.")
-            SafeSetDownloadPercent(80)
-            SafeSetMarquee()
+            If InstallSQL Then
+                pHandle = System.Diagnostics.Process.Start(sDownloadPath + "SQLExpress\Setup.exe", "/qb SAPWD=""" + My.Settings.SQLSAPassword + """ INSTANCENAME=ProGold SECURITYMODE=SQL DISABLENETWORKPROTOCOLS=0 ADDLOCAL=ALL INSTALLSQLDIR=""" + InstallDrive + "Pro Gold i2\\Microsoft SQL Server""")
+                SafeUpdateProgress("Installing SQL Server Express", 1, "Installing Pro Gold i2.")
+                SafeSetDownloadPercent(80)
+                SafeSetMarquee()
 
-            pHandle.WaitForExit()
-            Try
-                oFootPrints.WriteSuccess(FootPrints.FootPrintType.Install_SQL_Server, 0)
-            Catch ex As Exception
+                pHandle.WaitForExit()
+                Try
+                    oFootPrints.WriteSuccess(FootPrints.FootPrintType.Install_SQL_Server, 0)
+                Catch ex As Exception
 
-            End Try
+                End Try
+            End If
 
             SafeHideProgress()
             SafeSetTopMostFalse()
@@ -572,8 +576,8 @@ Public Class InstallProgress
                 Return False
             Catch ex As Exception
                 System.Threading.Thread.Sleep(1000)
-                If ex.Message <> "An existing connection was forcibly closed by the remote host" Then
-                    iRetry += 1
+                iRetry += 1
+                If ex.Message <> "An existing connection was forcibly closed by the remote host" Or iRetry = 3 Then
                     If iRetry = 3 Then
                         MessageBox.Show(ex.Message, "FTP Retry Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Application.DoEvents()

@@ -401,7 +401,7 @@ Public Class Register
             sBottom = "</table>"
 
             ipLocal = GetLocalIP()
-            sLocalIP = ipLocal.ToString
+            sLocalIP = ipLocal?.ToString
 
             sFields &= sFields1.Replace("{FieldName}", "Company Name: ").Replace("{FieldValue}", Me.tbCompanyName.Text)
             sFields &= sFields1.Replace("{FieldName}", "Contact Name: ").Replace("{FieldValue}", Me.tbFirstName.Text & " " & Me.tbLastName.Text)
@@ -513,7 +513,7 @@ Public Class Register
             oReg = Registry.ClassesRoot.OpenSubKey(sSubKey)
         Catch ex As Exception
             MessageBox.Show("Unable to find registry information." & vbNewLine & vbNewLine & ex.Message, "Check Access Version Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
+            Return ""
         End Try
 
         'If we find an Access version installed
@@ -524,8 +524,9 @@ Public Class Register
                 sPath = oReg.GetValue("")
             Catch ex As Exception
                 MessageBox.Show("Unable to find registry value." & vbNewLine & vbNewLine & ex.Message, "Check Access Version Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Return False
+                Return ""
             End Try
+            oReg.Close()
 
         End If
 
@@ -668,7 +669,9 @@ Public Class Register
         Stream = client.OpenRead("http://support.vendor.example/whois.aspx")
         sr = New StreamReader(Stream)
 
-        Return sr.ReadToEnd
+        GetPublicIP = sr.ReadToEnd
+        sr.Close()
+        client.Dispose()
     End Function
     Public Sub ShowDidYouKnow()
         Dim oDR As SqlClient.SqlDataReader
@@ -863,7 +866,7 @@ Public Class Register
 
 
         'Make sure first char in not a 1 or 0
-        If CInt(sPhoneNumber.Substring(0, 1)) < 2 Then
+        If CInt(sPhoneNumber.TrimStart("("c).Substring(0, 1)) < 2 Then
             bFlag = False
         End If
 
@@ -996,7 +999,7 @@ Public Class Register
                                           "', @CompanyZip='" & dbSql.FixSQL(Me.tbZip.Text, "", "") & _
                                           "', @DisplayCompanyName='" & dbSql.FixSQL(Me.tbCompanyName.Text, "", "") & _
                                           "', @DisplayCompanyAddress='" & dbSql.FixSQL(Me.tbAddress1.Text, "", "") & _
-                                          "', @DisplayCompanyAddress2='" & dbSql.FixSQL(Me.tbCompanyName.Text, "", "") & _
+                                          "', @DisplayCompanyAddress2='" & dbSql.FixSQL(Me.tbAddress2.Text, "", "") & _
                                           "', @DisplayCompanyCity='" & dbSql.FixSQL(Me.tbCity.Text, "", "") & _
                                           "', @DisplayCompanyState='" & dbSql.FixSQL(Me.cbState.SelectedValue, "", "") & _
                                           "', @DisplayCompanyZip='" & dbSql.FixSQL(Me.tbZip.Text, "", "") & _
@@ -1014,7 +1017,7 @@ Public Class Register
 
                     End If
                 End If
-                dr.Close()
+                If Not dr Is Nothing Then dr.Close()
                 dbSql.CloseConnection()
 
                 If iVMLCompanyID > 0 Then
@@ -1049,7 +1052,7 @@ Public Class Register
                                 WriteRegistrationSettings(iVMLCompanyID, "")
                             End If
                         End If
-                        dr.Close()
+                        If Not dr Is Nothing Then dr.Close()
                         If iSupportID > 0 Then
                             dbSql.Execute("Insert into dbo.[Phone Book](Company_ID,[Last Name],[First Name],[Phone Number],[Email Address],[Fax Number],[Title]) Values(" & iSupportID & ",'" & dbSql.FixSQL(Me.tbLastName.Text, "", "") & "','" & dbSql.FixSQL(Me.tbFirstName.Text, "", "") & "','" & dbSql.FixSQL(Me.tbPhone.Text, "", "") & "','" & dbSql.FixSQL(Me.tbEmail.Text, "", "") & "','" & dbSql.FixSQL(Me.tbFax.Text, "", "") & "','Contact')")
                         End If

@@ -13,7 +13,7 @@ Imports Microsoft.Win32
 ''' <summary>
 ''' Holds one shared SqlConnection, one shared SqlCommand and the last SqlDataReader, so every
 ''' method on an instance works against the same connection. Connection settings come from the
-''' registry, from GlobalSQLSettings, or from fixed values. Every failure is reported in one of two
+''' registry, from GlobalSQLSettings, or from the program's settings. Every failure is reported in one of two
 ''' ways: when Ineractive is False a MessageBox is shown, and when it is True the message goes to
 ''' ProGoldEventLogs instead.
 ''' </summary>
@@ -221,7 +221,7 @@ Imports Microsoft.Win32
     End Function
 
     ''' <summary>
-    ''' Uses fixed settings instead of the registry. It skips SetCompanyValues, so sCompanyName and
+    ''' Uses the program's settings instead of the registry. It skips SetCompanyValues, so sCompanyName and
     ''' sSoftwareName keep their earlier values.
     ''' </summary>
     Public Function OpenVMLConnection() As Boolean
@@ -284,13 +284,14 @@ Imports Microsoft.Win32
     End Function
 
     ''' <summary>
-    ''' Any exception from Close is swallowed; closing a connection that is already closed is
-    ''' harmless.
+    ''' Returns True once closed. Any exception from Close is swallowed and gives False; closing a
+    ''' connection that is already closed is harmless.
     ''' </summary>
     Public Function CloseConnection() As Boolean
         ' accepts no parameters
         Try
             conn.Close()
+            Return True
         Catch
         End Try
     End Function
@@ -432,10 +433,10 @@ Imports Microsoft.Win32
     End Function
 
     ''' <summary>
-    ''' Runs without any MessageBox or event-log output and simply returns False when the command
-    ''' throws.
+    ''' Runs without any MessageBox or event-log output. When the command throws it returns False
+    ''' and hands the exception back in exError.
     ''' </summary>
-    Public Function Execute(ByVal sSqlStr As String, ByVal exError As Exception) As Boolean
+    Public Function Execute(ByVal sSqlStr As String, ByRef exError As Exception) As Boolean
         ' accepts the sql string
         ' returns the true or false
         Try    ' open connection if it is closed
@@ -822,6 +823,7 @@ Imports Microsoft.Win32
                 End If
                 Return False
             End Try
+            reg.Close()
         Else
             ' The global values are copied as they are, with no checks.
             sServer = GlobalSQLSettings.ServerIP
@@ -840,12 +842,14 @@ Imports Microsoft.Win32
     ''' <summary>
     ''' Returns "server|user|password|database", for example "S1|sa|pw|DB", or an empty string when
     ''' the settings cannot be loaded. A value containing "|" makes the fields ambiguous to anyone
-    ''' splitting the string.
+    ''' splitting the string. The settings are read into an instance of their own, so this
+    ''' instance's connection may be open.
     ''' </summary>
     Public Function GetPGConnectionParams() As String
         Dim sRet As String = ""
-        If PGConnectionSettings() Then
-            sRet = Server & "|" & UserID & "|" & Password & "|" & Database
+        Dim oSettings As New SQL(Ineractive)
+        If oSettings.PGConnectionSettings() Then
+            sRet = oSettings.Server & "|" & oSettings.UserID & "|" & oSettings.Password & "|" & oSettings.Database
         End If
         Return sRet
     End Function
@@ -858,8 +862,8 @@ Imports Microsoft.Win32
     Private Function VMLConnectionSettings() As Boolean
         sServer = My.Settings.SQLServer
         sDatabase = "Progress"
-        sUserID = "BelbevikClients"
-        sPassword = "<password>"
+        sUserID = My.Settings.SQLUserID
+        sPassword = My.Settings.SQLPassword
         sqlConnectionString = "Data Source=" & sServer & ";Initial Catalog=" & sDatabase & ";User ID=" & sUserID & ";Password=" & sPassword & ";MultipleActiveResultSets=True"
         conn.ConnectionString = sqlConnectionString
         Return True
@@ -873,8 +877,8 @@ Imports Microsoft.Win32
 
         sServer = My.Settings.SQLServer
         sDatabase = "SupportCenter"
-        sUserID = "BelbevikClients"
-        sPassword = "<password>"
+        sUserID = My.Settings.SQLUserID
+        sPassword = My.Settings.SQLPassword
         sqlConnectionString = "Data Source=" & sServer & ";Initial Catalog=" & sDatabase & ";User ID=" & sUserID & ";Password=" & sPassword & ";MultipleActiveResultSets=True"
         conn.ConnectionString = sqlConnectionString
         Return True

@@ -93,11 +93,15 @@ End Module
 
 <SetUpFixture>
 Public Class StandIns
-    ''' <summary>Points the SQLServer setting at the SQL Server stand-in, as ./start does in the program's
-    ''' config (Mono reads settings from the runner's config, not the tests').</summary>
+    ''' <summary>Gives the program the settings of its own config (Mono reads settings from the runner's
+    ''' config, not the program's) and points SQLServer at the SQL Server stand-in, as ./start does.</summary>
     <OneTimeSetUp>
     Public Sub UseTheSqlServerStandIn()
         Dim oSettings = GetType(SQL).Assembly.GetType("InstallProGold.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim oConfig = Configuration.ConfigurationManager.OpenExeConfiguration(GetType(SQL).Assembly.Location)
+        For Each oSetting As Configuration.SettingElement In CType(oConfig.GetSection("applicationSettings/InstallProGold.My.MySettings"), Configuration.ClientSettingsSection).Settings
+            oSettings(oSetting.Name) = oSetting.Value.ValueXml.InnerText
+        Next
         oSettings("SQLServer") = "127.0.0.1,1433"
     End Sub
 End Class

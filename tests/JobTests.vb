@@ -69,6 +69,7 @@ Public Class JobTests
             Assert.AreNotEqual("", Registration("KeyCode"))
             Assert.IsTrue(WaitFor(Function() Registration("Complete") = "Success" AndAlso StandInLog.Contains("Vista_Tray.exe"), 120), String.Join(" | ", oAnswer.Seen))
         End Using
+        Assert.IsFalse(StandInLog.Contains("Setup.exe"), "a workstation installs no SQL Server")
     End Sub
 
     <Test, Order(3)>
@@ -131,6 +132,16 @@ Public Class JobTests
         StringAssert.Contains("Setup.exe [/qb] [SAPWD=<SA_PASSWORD>] [INSTANCENAME=ProGold]", sLog)
         ' The program does not wait for what it launches last.
         Assert.IsTrue(WaitFor(Function() StandInLog.Contains("Vista_Tray.exe [/hide]") AndAlso StandInLog.Contains("Pro_Gold_Ent.ade []"), 10))
+
+        ' A rerun after a recorded download goes on to the install.
+        File.WriteAllText(Environment.GetEnvironmentVariable("STANDIN_LOG"), "")
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\BraraDor\ProGoldE\Registration").DeleteValue("Complete")
+        Using oAnswer As New DialogAnswerer
+            Dim f As New InstallProgress With {.InstallDrive = "/", .oFootPrints = New FootPrints}
+            f.Show()
+            Assert.IsTrue(WaitFor(Function() Registration("Complete") = "Success", 60), String.Join(" | ", oAnswer.Seen))
+        End Using
+        StringAssert.Contains("SetupProGoldi2.msi [/qn]", StandInLog)
     End Sub
 
     <Test, Order(6)>

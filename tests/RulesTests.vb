@@ -41,6 +41,7 @@ Public Class RulesTests
             Assert.IsTrue(f.isValidPhone("5551234567"))
             Assert.IsFalse(f.isValidPhone("1551234567"), "starts with 1")
             Assert.IsFalse(f.isValidPhone("5555555555"), "one digit throughout")
+            Assert.IsTrue(f.isValidPhone("(555) 123-4567"), "the (123) 456-7890 form")
             Assert.IsTrue(f.isValidEmail("ann.lake@mail.lakeside.com"))
             Assert.IsTrue(f.isValidEmail("ann@[10.0.0.1]"))
             Assert.IsFalse(f.isValidEmail("ann@lakeside"))
@@ -66,6 +67,37 @@ Public Class RulesTests
         Assert.AreEqual("NULL", oSQL.FixSQL(DBNull.Value, "'"))
         Assert.AreEqual("'n/a'", oSQL.FixSQL(Nothing, "'", "n/a"))
         Assert.AreEqual("42", oSQL.FixSQL(42))
+    End Sub
+
+    <Test>
+    Public Sub SQL_HandsBackTheErrorOfAFailedStatement()
+        Dim oSQL As New SQL(False)
+        Dim exError As Exception = Nothing
+        Assert.IsTrue(oSQL.OpenVMLConnection)
+        Assert.IsFalse(oSQL.Execute("Insert into NoSuchTable Values(1)", exError))
+        Assert.IsNotNull(exError)
+        oSQL.CloseConnection()
+    End Sub
+
+    <Test>
+    Public Sub SQL_ReadsTheOfficeSettingsWhileItsConnectionIsOpen()
+        Dim oKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Belbevik Systems\ProGoldE\DataPath")
+        Dim oSQL As New SQL(True)
+        Try
+            For Each sName As String In {"Server=127.0.0.1,1433", "Database=Progress", "UserID=BelbevikClients", "Password=<password>"}
+                oKey.SetValue(sName.Split("="c)(0), sName.Split("="c)(1))
+            Next
+            Assert.IsTrue(oSQL.OpenPGConnection)
+            Assert.AreEqual("127.0.0.1,1433|BelbevikClients|<password>|Progress", oSQL.GetPGConnectionParams)
+        Finally
+            oSQL.CloseConnection()
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\Belbevik Systems")
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub WebChecker_ReturnsThePage()
+        Assert.AreEqual("127.0.0.1", New WebChecker().AttemptConnect("support.example/whois.aspx"))
     End Sub
 
     <Test>

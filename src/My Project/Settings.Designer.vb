@@ -1,5 +1,6 @@
-' My.Settings: the help page opened on errors, the downloader's mail template that Register fills, and the
-' vendor's SQL Server name.
+' My.Settings: the help page opened on errors, the downloader's mail template that Register fills, the
+' vendor's SQL Server name, and the logins (SQL Server, FTP fallback, the local SQL Server's sa), which have
+' no default here: their values are in app.config alone.
 Namespace My
 
     Partial Friend NotInheritable Class MySettings
@@ -34,6 +35,41 @@ Namespace My
         Public ReadOnly Property SQLServer() As String
             Get
                 Return CType(Me("SQLServer"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute()> _
+        Public ReadOnly Property SQLUserID() As String
+            Get
+                Return CType(Me("SQLUserID"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute()> _
+        Public ReadOnly Property SQLPassword() As String
+            Get
+                Return CType(Me("SQLPassword"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute()> _
+        Public ReadOnly Property FTPUserID() As String
+            Get
+                Return CType(Me("FTPUserID"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute()> _
+        Public ReadOnly Property FTPPassword() As String
+            Get
+                Return CType(Me("FTPPassword"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute()> _
+        Public ReadOnly Property SQLSAPassword() As String
+            Get
+                Return CType(Me("SQLSAPassword"), String)
             End Get
         End Property
     End Class
