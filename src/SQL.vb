@@ -14,7 +14,7 @@ Imports Microsoft.Win32
 ''' Holds one shared SqlConnection, one shared SqlCommand and the last SqlDataReader, so every
 ''' method on an instance works against the same connection. Connection settings come from the
 ''' registry, from GlobalSQLSettings, or from the program's settings. Every failure is reported in one of two
-''' ways: when Ineractive is False a MessageBox is shown, and when it is True the message goes to
+''' ways: when NonInteractive is False a MessageBox is shown, and when it is True the message goes to
 ''' ProGoldEventLogs instead.
 ''' </summary>
 <System.Diagnostics.DebuggerNonUserCode()> Public Class SQL
@@ -80,27 +80,27 @@ Imports Microsoft.Win32
     ''' <summary>
     ''' False shows a MessageBox on error; True writes to the event log instead.
     ''' </summary>
-    Private Ineractive As Boolean = False
+    Private NonInteractive As Boolean = False
 
     ''' <summary>
     ''' Leaves the connection string empty until a settings method or a property setter builds one.
     ''' OpenConnection called before then fails and takes the error path.
     ''' </summary>
-    Public Sub New(Optional ByVal bIneractive As Boolean = False)
+    Public Sub New(Optional ByVal bNonInteractive As Boolean = False)
         MyBase.New()
-        Ineractive = bIneractive
+        NonInteractive = bNonInteractive
     End Sub
 
     ''' <summary>
     ''' Builds both connection strings at once, so OpenConnection can be called straight away.
     ''' </summary>
-    Public Sub New(ByVal Server As String, ByVal UserID As String, ByVal Password As String, ByVal Database As String, Optional ByVal bIneractive As Boolean = False)
+    Public Sub New(ByVal Server As String, ByVal UserID As String, ByVal Password As String, ByVal Database As String, Optional ByVal bNonInteractive As Boolean = False)
         MyBase.New()
         sServer = Server
         sUserID = UserID
         sPassword = Password
         sDatabase = Database
-        Ineractive = bIneractive
+        NonInteractive = bNonInteractive
         PopulateConnStr()
     End Sub
 
@@ -208,7 +208,7 @@ Imports Microsoft.Win32
             SetCompanyValues()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to open Pro Gold i2 database." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Pro Gold i2 Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -230,7 +230,7 @@ Imports Microsoft.Win32
             conn.Open()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to open Pro Gold i2 database." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Pro Gold i2 Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -250,7 +250,7 @@ Imports Microsoft.Win32
             conn.Open()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to open Pro Gold i2 database." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Pro Gold i2 Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -272,7 +272,7 @@ Imports Microsoft.Win32
             conn.Open()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to open Pro Gold i2 database." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Pro Gold i2 Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -314,7 +314,7 @@ Imports Microsoft.Win32
             rst = comm.ExecuteReader
             Return rst
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to retrieve data." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -344,7 +344,7 @@ Imports Microsoft.Win32
             rst = comm.ExecuteReader
             Return rst
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to retrieve data." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -394,7 +394,7 @@ Imports Microsoft.Win32
             comm.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to update databse." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -421,7 +421,7 @@ Imports Microsoft.Win32
             comm.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to update databse." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -488,7 +488,7 @@ Imports Microsoft.Win32
             comm.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to insert image." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -526,7 +526,7 @@ Imports Microsoft.Win32
             cmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to store batch." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -582,7 +582,7 @@ Imports Microsoft.Win32
             cmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to store results." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -662,7 +662,7 @@ Imports Microsoft.Win32
             bShowOnReport = par11.Value
             Return True
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show("Unable to send error." & ControlChars.CrLf & ControlChars.CrLf & ex.Message, "Populate Reader Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -734,7 +734,7 @@ Imports Microsoft.Win32
             ' The reader is closed here, but rst still refers to it.
             CoRst.Close()
         Catch ex As Exception
-            If Not Ineractive Then
+            If Not NonInteractive Then
                 MessageBox.Show(ex.Message, "Set Company Values Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Else
                 Dim EVENTS As New ProGoldEventLogs
@@ -759,7 +759,7 @@ Imports Microsoft.Win32
                 ' GetValue below then throws, and that is reported as a missing server entry.
                 reg = Registry.CurrentUser.OpenSubKey("SOFTWARE\Belbevik Systems\ProGoldE\DataPath")
             Catch ex As Exception
-                If Not Ineractive Then
+                If Not NonInteractive Then
                     MessageBox.Show(ex.Message, "Unable to find registry information", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Else
                     Dim EVENTS As New ProGoldEventLogs
@@ -775,7 +775,7 @@ Imports Microsoft.Win32
                 ' Option Strict Off allows the Object to be assigned to a String.
                 sServer = reg.GetValue("Server")
             Catch ex As Exception
-                If Not Ineractive Then
+                If Not NonInteractive Then
                     MessageBox.Show(ex.Message, "Unable to find server entry", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Else
                     Dim EVENTS As New ProGoldEventLogs
@@ -788,7 +788,7 @@ Imports Microsoft.Win32
             Try
                 sDatabase = reg.GetValue("Database")
             Catch ex As Exception
-                If Not Ineractive Then
+                If Not NonInteractive Then
                     MessageBox.Show(ex.Message, "Unable to find database entry", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Else
                     Dim EVENTS As New ProGoldEventLogs
@@ -801,7 +801,7 @@ Imports Microsoft.Win32
             Try
                 sPassword = reg.GetValue("Password")
             Catch ex As Exception
-                If Not Ineractive Then
+                If Not NonInteractive Then
                     MessageBox.Show(ex.Message, "Unable to find password entry", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Else
                     Dim EVENTS As New ProGoldEventLogs
@@ -814,7 +814,7 @@ Imports Microsoft.Win32
             Try
                 sUserID = reg.GetValue("UserID")
             Catch ex As Exception
-                If Not Ineractive Then
+                If Not NonInteractive Then
                     MessageBox.Show(ex.Message, "Unable to find userid entry", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Else
                     Dim EVENTS As New ProGoldEventLogs
@@ -847,7 +847,7 @@ Imports Microsoft.Win32
     ''' </summary>
     Public Function GetPGConnectionParams() As String
         Dim sRet As String = ""
-        Dim oSettings As New SQL(Ineractive)
+        Dim oSettings As New SQL(NonInteractive)
         If oSettings.PGConnectionSettings() Then
             sRet = oSettings.Server & "|" & oSettings.UserID & "|" & oSettings.Password & "|" & oSettings.Database
         End If
