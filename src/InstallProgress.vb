@@ -166,7 +166,7 @@ Public Class InstallProgress
         Try
             Dim SQ As New SQL(False)
             Dim i As Integer = 0
-            Dim oCrypt As Object = New RC4Crypt
+            Dim oCrypt As New RC4Crypt
 
             If SQ.OpenVMLConnection Then
                 Dim dr As SqlClient.SqlDataReader
@@ -552,10 +552,8 @@ Public Class InstallProgress
     ' File Download
     '======================================
     Public Function Download_File(ByVal oFTP As FTP(Of InstallProgress), ByVal ServerPath As String, ByVal LocalPath As String, ByVal ServerFile As String, ByVal LocalFile As String, Optional ByVal bSendSuccess As Boolean = True) As Boolean
-        Dim FuncName As String = "Download_File"
         Dim bReturn As Boolean = True
         Dim iRetry = 0
-        Dim sRetryMsg As String = String.Empty
 
         Do While iRetry < 3 'Retry Logic
             Try

@@ -7,7 +7,7 @@ Public Class ParamCypher
     Private oParams As New List(Of String)
 
     Public Sub AddParam(ByVal sName As String, ByVal sValue As String)
-        oParams.Add(Uri.EscapeDataString(sName) & "=" & Uri.EscapeDataString(CStr(sValue)))
+        oParams.Add(Uri.EscapeDataString(sName) & "=" & Uri.EscapeDataString(sValue))
     End Sub
 
     Public Function EncryptParams(ByVal dExpires As Date) As String

@@ -13,9 +13,9 @@ Public Class RC4Crypt
     Public Function RC4(ByVal sText As String, ByVal sKey As String, ByVal Options As RC4EncryptOptions) As String
         Dim aData As Byte()
         If Options = RC4EncryptOptions.Encrypt Then
-            aData = Encoding.UTF8.GetBytes(CStr(sText))
+            aData = Encoding.UTF8.GetBytes(sText)
         Else
-            sText = CStr(sText).Trim
+            sText = sText.Trim
             If sText.Length Mod 2 <> 0 Then Return ""
             ReDim aData(sText.Length \ 2 - 1)
             For i As Integer = 0 To aData.Length - 1

@@ -506,7 +506,6 @@ Public Class Register
         Dim sPath As String = ""
         Dim sSubKey As String
         Dim oReg As RegistryKey
-        Dim oRegValue As String
 
         sSubKey = "Access.Application." & Version & "\Shell\Open\Command\"
         Try
@@ -1152,12 +1151,10 @@ Public Class Register
         Return sPrefix & sName
     End Function
     Public Function CreateDatabaseCode(ByVal sDBName As String) As String
-        Dim iLen As Integer
         Dim iStartingPos As Integer
         Dim oRC4Crypt As New RC4Crypt
 
         If sDBName <> "" Then
-            iLen = Len(sDBName)
             iStartingPos = InStr(1, sDBName, "_")
             sDBName = Mid(sDBName, iStartingPos + 1)
 
