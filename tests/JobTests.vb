@@ -1,5 +1,5 @@
-' One test a job of ../shared/PLAN.md, through the program's forms and classes, against the stand-ins
-' that stubs/with-stand-ins starts.
+' One test a job, through the program's forms and classes, against the stand-ins that
+' stubs/with-stand-ins starts.
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -35,7 +35,7 @@ Public Class JobTests
     End Function
 
     <Test, Order(1)>
-    Public Sub Job1_StartFillsTheListsAndLogsTheLaunch()
+    Public Sub StartFillsTheListsAndLogsTheLaunch()
         Dim iLaunches As Integer = CInt(Scalar("Select count(*) from FootPrints where FootPrintTypeID=1"))
         Dim iMails As Integer = CInt(Scalar("Select count(*) from MailOutbox"))
         Using f As New Register
@@ -48,10 +48,10 @@ Public Class JobTests
         Assert.AreEqual(iMails + 1, CInt(Scalar("Select count(*) from MailOutbox")))
     End Sub
 
-    ' Jobs 2 and 5 run last: once InstallProgress has ended with Application.Exit, Mono keeps the next
-    ' Register's first web request waiting for its 100 s timeout.
+    ' The workstation registration and the install run last: once InstallProgress has ended with
+    ' Application.Exit, Mono keeps the next Register's first web request waiting for its 100 s timeout.
     <Test, Order(7)>
-    Public Sub Job2_WorkstationCodeWritesTheRegistration()
+    Public Sub WorkstationCodeWritesTheRegistration()
         File.WriteAllText(Environment.GetEnvironmentVariable("STANDIN_LOG"), "")
         Using oAnswer As New DialogAnswerer
             Dim f As New Register
@@ -73,7 +73,7 @@ Public Class JobTests
     End Sub
 
     <Test, Order(3)>
-    Public Sub Job3_ValidFormAsksToConfirmTheEmail()
+    Public Sub ValidFormAsksToConfirmTheEmail()
         Using f As Register = FilledRegister(), oAnswer As New DialogAnswerer
             Dim tc As TabControl = Member(f, "tcInformation")
             Member(f, "tbEmail").Text = "ann@harbour"
@@ -91,7 +91,7 @@ Public Class JobTests
     End Sub
 
     <Test, Order(4)>
-    Public Sub Job4_FinalizeRegistersTheOfficeAndSendsTheMails()
+    Public Sub FinalizeRegistersTheOfficeAndSendsTheMails()
         Dim iMails As Integer
         Using f As Register = FilledRegister()
             iMails = CInt(Scalar("Select count(*) from MailOutbox"))
@@ -108,7 +108,7 @@ Public Class JobTests
     End Sub
 
     <Test, Order(5)>
-    Public Sub Job7_HelpLinkOpensThePageAndFootprintsCarryTheWhoisAddress()
+    Public Sub HelpLinkOpensThePageAndFootprintsCarryTheWhoisAddress()
         Using f As New Register
             f.Show()
             CallMember(Member(f, "lblPage21"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Member(f, "lblPage21").Links(0)))
@@ -118,7 +118,7 @@ Public Class JobTests
     End Sub
 
     <Test, Order(8)>
-    Public Sub Job5_InstallProgressDownloadsInstallsAndFinishes()
+    Public Sub InstallProgressDownloadsInstallsAndFinishes()
         File.WriteAllText(Environment.GetEnvironmentVariable("STANDIN_LOG"), "")
         Using oAnswer As New DialogAnswerer
             Dim f As New InstallProgress With {.InstallDrive = "/", .oFootPrints = New FootPrints}
@@ -145,7 +145,7 @@ Public Class JobTests
     End Sub
 
     <Test, Order(6)>
-    Public Sub Job6_InstallMenuRunsAnInstallerAfterTheSupportCode()
+    Public Sub InstallMenuRunsAnInstallerAfterTheSupportCode()
         ' The install set, laid out as a download leaves it (drive C: is the root here).
         Directory.CreateDirectory(InstallFolder)
         File.Copy(Path.Combine(TestContext.CurrentContext.TestDirectory, "../../../../run/ftp/ProGoldInstallFiles/ProGoldi2InstallB.exe"), InstallFolder & "ProGoldi2InstallB.exe", True)
